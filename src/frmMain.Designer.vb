@@ -39,12 +39,12 @@ Partial Class frmMain
         'txtCommentary
         '
         Me.txtCommentary.Font = New System.Drawing.Font("Microsoft Sans Serif", 10.2!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.txtCommentary.Location = New System.Drawing.Point(-102, -18)
+        Me.txtCommentary.Location = New System.Drawing.Point(12, 12)
         Me.txtCommentary.Multiline = True
         Me.txtCommentary.Name = "txtCommentary"
         Me.txtCommentary.ReadOnly = True
         Me.txtCommentary.ScrollBars = System.Windows.Forms.ScrollBars.Vertical
-        Me.txtCommentary.Size = New System.Drawing.Size(855, 512)
+        Me.txtCommentary.Size = New System.Drawing.Size(741, 482)
         Me.txtCommentary.TabIndex = 2
         '
         'frmMain

@@ -42,6 +42,7 @@ Public Class frmMain
                     If (i = 0) Then
                         MsgBox("Format error in qmcfg.dat", MsgBoxStyle.Exclamation)
                         Dispose()
+                        Exit Sub
                     End If
                     key = Strings.Left(line, i - 1)
                     value = Mid$(line, i + 1)
@@ -67,6 +68,7 @@ Public Class frmMain
                                     If (i = 0) Then
                                         MsgBox("Format error in qmcfg.dat", MsgBoxStyle.Exclamation)
                                         Dispose()
+                                        Exit Sub
                                     End If
                                     Dim s, d As String
                                     s = MyPath + "\" + Strings.Left(value, i - 1)

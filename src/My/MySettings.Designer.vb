@@ -44,4 +44,16 @@ Namespace My
             End Get
         End Property
     End Class
+
+    ''' <summary>
+    ''' My.Settings: the settings' shared instance, saved on exit by AutoSaveSettings.
+    ''' </summary>
+    <Global.Microsoft.VisualBasic.HideModuleNameAttribute()> _
+    Friend Module MySettingsProperty
+        Friend ReadOnly Property Settings() As Global.qmsetup.My.MySettings
+            Get
+                Return Global.qmsetup.My.MySettings.Default
+            End Get
+        End Property
+    End Module
 End Namespace
