@@ -84,6 +84,7 @@ Public Class InstallerTests
 
     <Fact>
     Public Sub ReadingRunsOnlyUpperCaseKeysOfApplication()
+        File.Delete(Path.Combine(dir, "mypath.txt"))
         Dim log = Install($"# COPY=one.txt;{work}/comment.txt
 
 [Other]
