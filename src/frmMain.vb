@@ -31,7 +31,7 @@ Public Class frmMain
         Do While Not line Is Nothing
             ' Blank lines and lines starting with # are skipped.
             If (line <> "") And (Strings.Left(line, 1) <> "#") Then
-                If Strings.Left(line, 1) = "[" Then
+                If Strings.Left(line, 1) = "[" And InStr(line, "]") > 0 Then
                     i = InStr(line, "]")
                     ' Section names are upper-cased, so "[Application]" matches APPLICATION, but
                     ' keys below must be upper case exactly.
@@ -96,6 +96,7 @@ Public Class frmMain
             ' This is checked after every line, so declining the licence stops before the next
             ' step.
             If abort Then
+                sr.Close()
                 commentary("Installation aborted")
                 Exit Sub
             End If
